@@ -47,7 +47,7 @@ Public Class Functions
 
             ms.Position = 0
             Using gs As New GZipStream(ms, CompressionMode.Decompress)
-                gs.Read(buffer, 0, buffer.Length)
+                gs.ReadExactly(buffer, 0, buffer.Length)
             End Using
             Return Encoding.UTF8.GetString(buffer)
         End Using
@@ -85,12 +85,13 @@ Public Class Functions
     ''' </summary>
     Shared Function getValue(ByVal fullString As String, ByVal valueIndex As Integer, ByVal seperator As String) As String
         If valueIndex = 0 Then
+            If Not fullString.Contains(seperator) Then Return fullString
             Return fullString.Remove(fullString.IndexOf(seperator))
         End If
 
         ' Drops one leading field per pass, up to and including its separator.
         For d = 0 To valueIndex - 1
-            fullString = fullString.Remove(0, fullString.IndexOf(seperator) + 1)
+            fullString = fullString.Remove(0, fullString.IndexOf(seperator) + seperator.Length)
         Next
         If fullString.Contains(seperator) Then
             While fullString.Contains(seperator)
@@ -103,10 +104,11 @@ Public Class Functions
 
     Shared ReadOnly Property Lines(ByVal Data As String) As String()
         Get
-            ' Each line loses at most one leading separator character, such as a space.
+            ' Each line loses at most one leading separator character, such as a space. A blank
+            ' line stays "".
             Dim theLines() As String = Data.Split(vbCrLf)
             For c = 0 To theLines.Count - 1
-                If Char.IsSeparator(theLines(c)(0)) Then
+                If theLines(c) <> "" AndAlso Char.IsSeparator(theLines(c)(0)) Then
                     theLines(c) = theLines(c).Remove(0, 1)
                 End If
             Next
