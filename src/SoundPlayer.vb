@@ -103,10 +103,10 @@ Public Class SoundPlayer
     Public Sub Add(ByVal Sound As Sound, Optional Replace As Boolean = True)
         Dim exist_already As Boolean = False
 
-        For Each snd As Sound In soundList
-            If snd.Name = Sound.Name Then
+        For i = 0 To soundList.Count - 1
+            If soundList(i).Name = Sound.Name Then
                 If Replace Then
-                    snd = Sound
+                    soundList(i) = Sound
                     exist_already = True
                 Else
                     ' With Replace False, an existing name throws and this sound is not added.
@@ -133,10 +133,10 @@ Public Class SoundPlayer
         For Each sound_object As Sound In Sounds
             Dim exist_already As Boolean = False
 
-            For Each snd As Sound In soundList
-                If snd.Name = sound_object.Name Then
+            For i = 0 To soundList.Count - 1
+                If soundList(i).Name = sound_object.Name Then
                     If Replace Then
-                        snd = sound_object
+                        soundList(i) = sound_object
                         exist_already = True
                     Else
                         Throw New Exception("Object already in this list. Change the ""Replace""-Statement to ""TRUE""")
