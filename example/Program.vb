@@ -16,7 +16,6 @@ Module Program
 End Module
 
 Public Class ExampleGame : Inherits Game
-    Public Pixel As Texture2D
     Public Batch As SpriteBatch
     Public Handler As ControlHandler
     Public Cursor As AppMouse
@@ -31,7 +30,7 @@ Public Class ExampleGame : Inherits Game
     End Sub
 
     Protected Overrides Sub LoadContent()
-        Pixel = New Texture2D(GraphicsDevice, 1, 1)
+        Dim Pixel As New Texture2D(GraphicsDevice, 1, 1)
         Pixel.SetData({Color.White})
         Batch = New SpriteBatch(GraphicsDevice)
         Handler = New ControlHandler With {.Controls = New List(Of Control)}

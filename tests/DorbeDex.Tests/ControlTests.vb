@@ -3,19 +3,14 @@ Imports Xunit
 
 Public Class ControlTests
 
-    Private Shared Function NewHandler(first As Button, second As Button) As ControlHandler
-        Dim handler As New ControlHandler With {.Controls = New List(Of Control)}
-        handler.AddControl(first)
-        handler.AddControl(second)
-        handler.Focus(second)
-        Return handler
-    End Function
-
     <Fact>
     Public Sub ClickFocusesOnlyTheButtonUnderTheMouse()
         Dim first As New Button(Nothing, 50, 20, New Vector2(0, 0))
         Dim second As New Button(Nothing, 50, 20, New Vector2(100, 0))
-        Dim handler = NewHandler(first, second)
+        Dim handler As New ControlHandler With {.Controls = New List(Of Control)}
+        handler.AddControl(first)
+        handler.AddControl(second)
+        handler.Focus(second)
         Dim mouse As New AppMouse(Nothing, 4, 4, Vector2.Zero)
 
         mouse.Position = New Vector2(300, 300)
