@@ -25,7 +25,7 @@ Public Class AppMouse
         If IsNothing(Boundings) = False Then
             ' Position follows the mouse only while it lies within Boundings' width and height
             ' measured from the origin; outside, the last in-bounds position is kept.
-            If _MouseState.X >= 0 And _MouseState.Y > 0 And _MouseState.X <= Boundings.Width And _MouseState.Y <= Boundings.Height Then
+            If _MouseState.X >= 0 And _MouseState.Y >= 0 And _MouseState.X <= Boundings.Width And _MouseState.Y <= Boundings.Height Then
                 Me.Position = New Vector2(_MouseState.X, _MouseState.Y)
             End If
         Else

@@ -6,9 +6,9 @@ Public MustInherit Class Control : Inherits BasicObject
         MyBase.New(Texture, Width, Height, Position)
     End Sub
     ''' <summary>
-    ''' Defaults to True, so a new control reports focus until a handler clears it.
+    ''' Defaults to False. ControlHandler.AddControl focuses the first control added; Focus moves it.
     ''' </summary>
-    Private isFocused As Boolean = True
+    Private isFocused As Boolean = False
     Property Focused As Boolean
         Get
             Return isFocused

@@ -31,8 +31,7 @@ Public Class ControlHandler
     End Sub
     Public Sub AddControl(ByVal Control As Control, ByVal doFocus As Boolean)
         controlList.Add(Control)
-        ' Controls start focused, so doFocus only acts on a control whose Focused was set False
-        ' beforehand.
+        ' doFocus focuses the new control and unfocuses the others, unless it is focused already.
         If Not Control.Focused Then
             If doFocus Then
                 Focus(Control)

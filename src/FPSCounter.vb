@@ -18,11 +18,11 @@ Public Class FpsCounter : Inherits GameComponent
     Public Overrides Sub Update(ByVal gameTime As GameTime)
         _Elapsed += gameTime.ElapsedGameTime.TotalSeconds
         ' Subtracting 1 instead of resetting keeps the overshoot, so windows do not drift longer
-        ' over time.
+        ' over time. The frame that closes a window is the first of the next.
         If _Elapsed > 1 Then
             _Elapsed -= 1
             _FrameRate = _Frames
-            _Frames = 0
+            _Frames = 1
         Else
             _Frames += 1
         End If

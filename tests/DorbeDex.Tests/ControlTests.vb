@@ -10,6 +10,8 @@ Public Class ControlTests
         Dim handler As New ControlHandler With {.Controls = New List(Of Control)}
         handler.AddControl(first)
         handler.AddControl(second)
+        Assert.True(first.Focused)
+        Assert.False(second.Focused)
         handler.Focus(second)
         Dim mouse As New AppMouse(Nothing, 4, 4, Vector2.Zero)
 
