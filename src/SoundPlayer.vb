@@ -131,24 +131,7 @@ Public Class SoundPlayer
         ' Every element must be a Sound or the cast throws. Elements handled before a throw stay
         ' in the list.
         For Each sound_object As Sound In Sounds
-            Dim exist_already As Boolean = False
-
-            For i = 0 To soundList.Count - 1
-                If soundList(i).Name = sound_object.Name Then
-                    If Replace Then
-                        soundList(i) = sound_object
-                        exist_already = True
-                    Else
-                        Throw New Exception("Object already in this list. Change the ""Replace""-Statement to ""TRUE""")
-                    End If
-                End If
-
-            Next
-
-            If exist_already = False Then
-                soundList.Add(sound_object)
-            End If
-
+            Add(sound_object, Replace)
         Next
 
     End Sub
